@@ -38,10 +38,10 @@ Public Class Form1
         Me.AxSigPlus1.KeyPadAddHotSpot(1, 1, 7, 100, 25, 20)
         Me.AxSigPlus1.KeyPadAddHotSpot(2, 1, 30, 155, 40, 20)
         Me.AxSigPlus1.KeyPadAddHotSpot(3, 1, 250, 155, 50, 20)
-        Dim bmc As New Bitmap(Application.StartupPath + "\check.bmp")
+        Dim bmc As New Bitmap(IO.Path.Combine(Application.StartupPath, "check.bmp"))
         Dim bmi As Bitmap
-        Dim bmt As New Bitmap(Application.StartupPath + "\topazlogo.bmp")
-        bmi = New Bitmap(Application.StartupPath + "\img4x5.bmp")
+        Dim bmt As New Bitmap(IO.Path.Combine(Application.StartupPath, "topazlogo.bmp"))
+        bmi = New Bitmap(IO.Path.Combine(Application.StartupPath, "img4x5.bmp"))
 
         check = bmc.GetHbitmap()
         topazlogo = bmt.GetHbitmap()
