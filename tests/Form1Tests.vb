@@ -26,14 +26,14 @@ Public Class Form1Tests
     ''' <summary>Presses the pen at the first LCD point, drags it through the others and lifts it.</summary>
     Private Sub Pen(ByVal ParamArray lcd() As Point)
         Dim pad = form.AxSigPlus1
-        Dim mouse = Sub(name As String, buttons As MouseButtons, p As Point) _
+        Dim mouse = Sub(name As String, p As Point) _
             GetType(Control).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(pad,
-                {New MouseEventArgs(buttons, 1, p.X * pad.ClientSize.Width \ 320, p.Y * pad.ClientSize.Height \ 240, 0)})
-        mouse("OnMouseDown", MouseButtons.Left, lcd(0))
+                {New MouseEventArgs(MouseButtons.Left, 1, p.X * pad.ClientSize.Width \ 320, p.Y * pad.ClientSize.Height \ 240, 0)})
+        mouse("OnMouseDown", lcd(0))
         For Each p In lcd.Skip(1)
-            mouse("OnMouseMove", MouseButtons.Left, p)
+            mouse("OnMouseMove", p)
         Next
-        mouse("OnMouseUp", MouseButtons.Left, lcd.Last())
+        mouse("OnMouseUp", lcd.Last())
     End Sub
 
     Private Function Lines() As String()
