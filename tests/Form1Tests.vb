@@ -41,6 +41,7 @@ Public Class Form1Tests
     End Function
 
     Private ReadOnly signature As Point() = {New Point(60, 205), New Point(100, 215), New Point(150, 150)}
+    Private ReadOnly firstBox As New Point(17, 80)
     Private ReadOnly clearButton As New Point(50, 165)
     Private ReadOnly okButton As New Point(275, 165)
 
@@ -115,13 +116,13 @@ Public Class Form1Tests
     <Fact>
     Public Sub Start_again_drops_the_signature_and_unticks_both_boxes()
         form.cmdStart.PerformClick()
-        Pen(New Point(17, 80))
+        Pen(firstBox)
         Pen(signature)
 
         form.cmdStart.PerformClick()
         Assert.Equal(0, form.AxSigPlus1.NumberOfTabletPoints())
         output.GetStringBuilder().Clear()
-        Pen(New Point(17, 80))
+        Pen(firstBox)
 
         Assert.StartsWith("LCDWriteBitmap(0, 3, 11, 74, 14, 13, ", Lines().Single())
     End Sub
