@@ -160,6 +160,8 @@ Public Class Form1
                 Thread.Sleep(2000)
                 Me.blnCheck1 = False
                 Me.blnCheck2 = False
+                Me.AxSigPlus1.LCDRefresh(2, 11, 74, 14, 13)
+                Me.AxSigPlus1.LCDRefresh(2, 11, 103, 14, 13)
                 Me.AxSigPlus1.LCDRefresh(2, 0, 180, 320, 59)
             End If
             Me.AxSigPlus1.ClearSigWindow(1)

@@ -103,13 +103,16 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub OK_with_no_signature_asks_for_one_and_stays_in_capture()
+    Public Sub OK_with_no_signature_asks_for_one_unticks_the_boxes_and_stays_in_capture()
         form.cmdStart.PerformClick()
+        Pen(firstBox)
 
         Pen(okButton)
 
         Assert.Contains("LCDWriteString(0, 2, 46, 186, 0, 0, 0, Please Sign Before Continuing...)", Lines())
-        Assert.Equal("LCDRefresh(2, 0, 180, 320, 59)", Lines().Last())
+        Assert.Equal({"LCDRefresh(2, 11, 74, 14, 13)",
+                      "LCDRefresh(2, 11, 103, 14, 13)",
+                      "LCDRefresh(2, 0, 180, 320, 59)"}, Lines().Skip(Lines().Length - 3))
         Assert.Equal(1, form.AxSigPlus1.TabletState)
     End Sub
 
