@@ -76,7 +76,7 @@ Public Class Form1
                 Me.AxSigPlus1.LCDWriteBitmap(0, 3, 11, 74, 14, 13, check.ToInt32())
                 blnCheck1 = True
             Else
-                Me.AxSigPlus1.LCDRefresh(0, 15, 74, 15, 14)
+                Me.AxSigPlus1.LCDRefresh(2, 11, 74, 14, 13)
                 blnCheck1 = False
             End If
         End If
@@ -86,7 +86,7 @@ Public Class Form1
                 Me.AxSigPlus1.LCDWriteBitmap(0, 3, 11, 103, 14, 13, check.ToInt32())
                 blnCheck2 = True
             Else
-                Me.AxSigPlus1.LCDRefresh(0, 15, 103, 15, 14)
+                Me.AxSigPlus1.LCDRefresh(2, 11, 103, 14, 13)
                 blnCheck2 = False
             End If
         End If

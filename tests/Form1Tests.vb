@@ -78,7 +78,7 @@ Public Class Form1Tests
         Dim shown = Lines()
         Assert.Equal(2, shown.Length)
         Assert.StartsWith("LCDWriteBitmap(0, 3, 11, " & checkY & ", 14, 13, ", shown(0))
-        Assert.Equal("LCDRefresh(0, 15, " & checkY & ", 15, 14)", shown(1))
+        Assert.Equal("LCDRefresh(2, 11, " & checkY & ", 14, 13)", shown(1))
         Assert.Equal(0, form.AxSigPlus1.NumberOfTabletPoints())
     End Sub
 
