@@ -109,10 +109,11 @@ Public Class Form1Tests
 
         Pen(okButton)
 
-        Assert.Contains("LCDWriteString(0, 2, 46, 186, 0, 0, 0, Please Sign Before Continuing...)", Lines())
+        Dim shown = Lines()
+        Assert.Contains("LCDWriteString(0, 2, 46, 186, 0, 0, 0, Please Sign Before Continuing...)", shown)
         Assert.Equal({"LCDRefresh(2, 11, 74, 14, 13)",
                       "LCDRefresh(2, 11, 103, 14, 13)",
-                      "LCDRefresh(2, 0, 180, 320, 59)"}, Lines().Skip(Lines().Length - 3))
+                      "LCDRefresh(2, 0, 180, 320, 59)"}, shown.Skip(shown.Length - 3))
         Assert.Equal(1, form.AxSigPlus1.TabletState)
     End Sub
 
